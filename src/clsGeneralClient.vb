@@ -259,7 +259,7 @@ Public Class clsGeneralClient
                 If m_bStop Then Exit Sub
                 ' here this connection is faaid
                 res = m_Parent.BeginInvoke(m_Parent._dlgTryToConnect, New Object() {m_sServer, m_Count})
-                m_Parent.BeginInvoke(m_Parent._dlgConnectionStateChanged, New Object() {m_sServer, enmConnectionState.DisConnect})
+                m_Parent.BeginInvoke(m_Parent._dlgConnectionStateChanged, New Object() {m_sServer, enmConnectionState.DisConnected})
                 ' The next attempt waits until the form has finished handling the retry notice,
                 ' checking every 100 ms whether to stop.
                 While Not (res.IsCompleted)
@@ -400,7 +400,7 @@ Label1:
                         ClearCommands()
                         SendCommand("CREDENTIAL_PLACEHOLDER")
                     ElseIf tempMsg.Contains("WellCome") Or (tempMsg.Contains("?") And UCase(tempMsg).Contains("UNKNOWN")) Then
-                        m_Parent.BeginInvoke(m_Parent._dlgConnectionStateChanged, New Object() {m_sServer, enmConnectionState.Connect})
+                        m_Parent.BeginInvoke(m_Parent._dlgConnectionStateChanged, New Object() {m_sServer, enmConnectionState.Connected})
                         m_dConnectTime = Now
                         m_dstarttime = Now
                         ' Adding the negative of the current value resets the counter to zero

@@ -112,15 +112,15 @@ Public Class frmTelnet
 
             ' These colours match the legend labels Label9 to Label13.
             Select Case t
-                Case enmMsgType.Unknwon
+                Case enmMsgType.Comment
                     lvs.ForeColor = Color.DarkGray
                 Case enmMsgType.Event
                     lvs.ForeColor = Color.Blue
                 Case enmMsgType.Command
                     lvs.ForeColor = Color.Green
-                Case enmMsgType.Manager
+                Case enmMsgType.Report
                     lvs.ForeColor = Color.SlateBlue
-                Case enmMsgType.Warning
+                Case enmMsgType.Unknown
                     lvs.ForeColor = Color.Red
 
             End Select
@@ -156,7 +156,7 @@ Public Class frmTelnet
                 lblStatus.Text = "Dis Connected"
                 btnReConnect.Text = "Connect"
                 lblStatus.ForeColor = Color.Red
-            Case enmConnectionState.Unkwon
+            Case enmConnectionState.UnKnown
                 lblStatus.Text = "UnKnown"
                 lblStatus.ForeColor = Color.Magenta
         End Select
