@@ -163,7 +163,7 @@ Public Class frmTelnet
     End Sub
 
     Sub ShowRetry(ByVal sserver As String, ByVal itry As Integer)
-
+        AddLog(sserver, sserver & "=>Connection lost, retry " & itry, enmMsgType.Comment)
     End Sub
 
     Public Sub New()
