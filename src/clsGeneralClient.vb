@@ -368,6 +368,7 @@ Public Class clsGeneralClient
         ' "A=>x" is handled here and "B" is kept for the next chunk.
         For j As Integer = LBound(sts) To UBound(sts) - 1
             Try
+                msgT = enmMsgType.Unknown
                 tempMsg = sts(j)
                 sServer = GetServer(tempMsg, bOut)
 
