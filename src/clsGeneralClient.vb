@@ -560,19 +560,26 @@ Label1:
                     End Try
                     If stCh.Length <= 0 Then Continue While
                     Phr = System.Text.Encoding.GetEncoding(1256).GetBytes(stCh)
-                    ns.Write(Phr, 0, Phr.Length)
-                    ' The credential text is masked before it reaches the log; the bytes already
-                    ' written are unchanged.
-                    stCh = stCh.Replace("CREDENTIAL_PLACEHOLDER", "[****]")
-                    m_Parent.BeginInvoke(m_Parent._dlgAddlog, New Object() {Me.Server, stCh, enmMsgType.Command})
-                    If m_qCommand.Count > 0 Then
-                        Try
-                            m_qCommand.Dequeue()
-                        Catch ex As Exception
+                    ' The write and the Dequeue hold the mutex of ClearCommands, so an answer to a
+                    ' prompt that arrives in between is not the command removed.
+                    m_mutexCommand.WaitOne()
+                    Try
+                        ns.Write(Phr, 0, Phr.Length)
+                        ' The credential text is masked before it reaches the log; the bytes already
+                        ' written are unchanged.
+                        stCh = stCh.Replace("CREDENTIAL_PLACEHOLDER", "[****]")
+                        m_Parent.BeginInvoke(m_Parent._dlgAddlog, New Object() {Me.Server, stCh, enmMsgType.Command})
+                        If m_qCommand.Count > 0 Then
+                            Try
+                                m_qCommand.Dequeue()
+                            Catch ex As Exception
 
-                        End Try
+                            End Try
 
-                    End If
+                        End If
+                    Finally
+                        m_mutexCommand.ReleaseMutex()
+                    End Try
                     System.Threading.Interlocked.Add(m_nSentBytes, CLng(Phr.Length))
                     Exit While
                 Catch ex As Exception
