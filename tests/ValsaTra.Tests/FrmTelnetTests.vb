@@ -9,10 +9,28 @@ Public Class FrmTelnetTests
         Return ArchiveServerSide.WaitFor(condition, nSeconds)
     End Function
 
+    ' The dialog is modal, so a timer running inside its loop answers it. Unasked, it is
+    ' cancelled, so a dialog that should not come fails the test instead of waiting.
+    Private Sub ShowForm(Optional ByVal answer As Action(Of dlgServerPort) = Nothing)
+        Dim tmr As New Timer With {.Interval = 100}
+        AddHandler tmr.Tick, Sub()
+                                 If Not m_Form.ServerPort.Visible Then Exit Sub
+                                 tmr.Stop()
+                                 If answer Is Nothing Then
+                                     m_Form.ServerPort.Cancel_Button.PerformClick()
+                                 Else
+                                     answer(m_Form.ServerPort)
+                                 End If
+                             End Sub
+        tmr.Start()
+        m_Form.Show()
+        tmr.Stop()
+    End Sub
+
     Private Sub Open()
         m_Form = New frmTelnet
         m_Form.InitPorts("127.0.0.1", m_Server.Port)
-        m_Form.Show()
+        ShowForm()
         Assert.True(m_Server.Accept(), "the client did not connect")
     End Sub
 
@@ -71,33 +89,22 @@ Public Class FrmTelnetTests
         Assert.Equal("دریافت شده", m_Form.lblcReceived.Text)
     End Sub
 
-    ' The dialog is modal, so a timer running inside its loop types the server and port.
-    Private Sub AnswerServerPortDialog(ByVal answer As Action(Of dlgServerPort))
-        Dim tmr As New Timer With {.Interval = 100}
-        AddHandler tmr.Tick, Sub()
-                                 If Not m_Form.ServerPort.Visible Then Exit Sub
-                                 tmr.Stop()
-                                 answer(m_Form.ServerPort)
-                             End Sub
-        tmr.Start()
-        m_Form = New frmTelnet
-        m_Form.Show()
-    End Sub
-
     <Fact>
     Public Sub ServerPortDialogConnectsToWhatWasTyped()
-        AnswerServerPortDialog(Sub(dlg)
-                                   dlg.txtServer.Text = "127.0.0.1"
-                                   dlg.txtPort.Text = m_Server.Port.ToString
-                                   dlg.OK_Button.PerformClick()
-                               End Sub)
+        m_Form = New frmTelnet
+        ShowForm(Sub(dlg)
+                     dlg.txtServer.Text = "127.0.0.1"
+                     dlg.txtPort.Text = m_Server.Port.ToString
+                     dlg.OK_Button.PerformClick()
+                 End Sub)
         Assert.True(m_Server.Accept())
         Assert.Equal("Connect to 127.0.0.1[Port:" & m_Server.Port & "]", m_Form.Text)
     End Sub
 
     <Fact>
     Public Sub ServerPortDialogCancelClosesTheProgram()
-        AnswerServerPortDialog(Sub(dlg) dlg.Cancel_Button.PerformClick())
+        m_Form = New frmTelnet
+        ShowForm(Sub(dlg) dlg.Cancel_Button.PerformClick())
         Assert.True(WaitFor(Function() Not m_Form.Visible))
         Assert.False(m_Server.Accept(1))
     End Sub
