@@ -9,7 +9,6 @@ Imports System.Threading
 
 Module ArchiveServer
     Private Class Session
-        Public Client As TcpClient
         Public Stream As NetworkStream
         Public Number As Integer
         Public Port As Integer
@@ -37,7 +36,7 @@ Module ArchiveServer
     End Sub
 
     Private Sub Serve(ByVal client As TcpClient)
-        Dim s As New Session With {.Client = client, .Stream = client.GetStream(),
+        Dim s As New Session With {.Stream = client.GetStream(),
             .Port = CType(client.Client.RemoteEndPoint, IPEndPoint).Port}
         SyncLock m_Sessions
             m_nLast += 1

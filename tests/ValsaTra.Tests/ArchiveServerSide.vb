@@ -13,7 +13,7 @@ Friend Class ArchiveServerSide
     Private ReadOnly m_Listener As New TcpListener(IPAddress.Loopback, 0)
     Public Client As TcpClient
     Public Received As String = ""
-    Public Shared ReadOnly Encoding1256 As Encoding = Encoding.GetEncoding(1256)
+    Private Shared ReadOnly Encoding1256 As Encoding = Encoding.GetEncoding(1256)
 
     Public Sub New()
         m_Listener.Start()
