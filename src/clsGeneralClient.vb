@@ -441,7 +441,7 @@ Label1:
 
             ' Keeps only the text after the final separator so the unfinished tail is joined with
             ' the next received chunk.
-            i = m_sMsg.LastIndexOf(".")
+            i = m_sMsg.LastIndexOfAny(sep)
             If i < 0 Then
                 i = m_sMsg.LastIndexOf("$")
             End If

@@ -119,7 +119,12 @@ Public Class FrmTelnetTests
         Assert.True(WaitFor(Function() LogLines().Count = 2))
         m_Server.Write("ent.*rest")
         Assert.True(WaitFor(Function() LogLines().Count = 3))
-        Assert.Equal(New List(Of String) From {"A=>one", "ARCHIVE=>سلام world", "event"}, LogLines())
+        ' A "." and then a "$" in one chunk: nothing before the "$" is kept for the next chunk.
+        m_Server.Write(".B=>x$")
+        Assert.True(WaitFor(Function() LogLines().Count = 5))
+        m_Server.Write("C=>y.")
+        Assert.True(WaitFor(Function() LogLines().Contains("C=>y")))
+        Assert.Equal(New List(Of String) From {"A=>one", "ARCHIVE=>سلام world", "event", "*rest", "B=>x", "C=>y"}, LogLines())
     End Sub
 
     <Fact>
