@@ -729,7 +729,9 @@ Label1:
                 End If
 
             Else
-                Return False
+                ' A command with no colon, such as the "?" that Help sends, is answered by the next
+                ' report.
+                Return True
             End If
             s1 = s1.Replace(vbLf, "").Replace(vbCr, "")
             If s1.Contains("SYMBOL") Then

@@ -231,6 +231,12 @@ Public Class FrmTelnetTests
         Assert.True(WaitFor(Function() LogLines().Contains("A=>given")))
         client.SendCommand("ABOUT?")
         Assert.True(m_Server.ReadUntil("ABOUT?" & vbCr))
+        ' Help blocks until the report that answers "?", so it runs beside the server's side.
+        Dim help As Threading.Tasks.Task(Of String) = Threading.Tasks.Task.Run(Function() client.Help)
+        Assert.True(m_Server.ReadUntil("ABOUT?" & vbCr & "?" & vbCr))
+        m_Server.Write("ARCHIVE=>the list.")
+        Assert.True(WaitFor(Function() help.IsCompleted))
+        Assert.Equal("the list", help.Result)
         client.DisConnect()
         Assert.False(m_Form.bRetry)
         Assert.True(m_Server.Closed())
