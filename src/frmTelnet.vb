@@ -31,15 +31,15 @@ Public Class frmTelnet
                 Dim i As Integer
                 Dim s As String = ""
                 For i = 0 To lvsMsg.Items.Count - 1
-                    If rbDateTime.Checked Then
-                        s += lvsMsg.Items(i).Text
+                    If rbDateTime.Checked AndAlso lvsMsg.Items(i).SubItems.Count > 1 Then
+                        s += "[" + lvsMsg.Items(i).Text + "]"
                     End If
                     ' Items added by btnSend have only one subitem, the command text. Log items
-                    ' have two, giving lines like "[time]message".
+                    ' have two, giving "[time]message" lines, or the message alone in raw mode.
                     If lvsMsg.Items(i).SubItems.Count = 1 Then
                         s += lvsMsg.Items(i).SubItems(0).Text + vbCrLf
                     Else
-                        s += "[" + lvsMsg.Items(i).SubItems(0).Text + "]" + lvsMsg.Items(i).SubItems(1).Text + vbCrLf
+                        s += lvsMsg.Items(i).SubItems(1).Text + vbCrLf
                     End If
                 Next
                 ' FileMode.Create overwrites an existing file.
@@ -70,12 +70,12 @@ Public Class frmTelnet
 
     Private Sub btnSend_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnSend.Click
         ' Nothing is shown or sent until a client exists with commands enabled. The command is
-        ' listed in green at the top.
+        ' listed in green at the end, after the log entries.
         If m_Client IsNot Nothing AndAlso m_Client.EnableCommands Then
             Dim lvs As New ListViewItem(cmbCommand.Text)
             lvs.ForeColor = Color.Green
 
-            lvsMsg.Items.Insert(0, lvs)
+            lvsMsg.Items.Add(lvs)
             m_Client.SendCommand(cmbCommand.Text)
         End If
     End Sub
