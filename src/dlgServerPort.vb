@@ -17,8 +17,9 @@ Public Class dlgServerPort
             Exit Sub
         End If
 
-        ' Only text that parses as an Int32 returns OK; a sign or surrounding spaces still parse.
-        If Int32.TryParse(txtPort.Text, lPort) = True Then
+        ' Only text that parses as a port from 1 to 65535 returns OK; a sign or surrounding spaces
+        ' still parse.
+        If Int32.TryParse(txtPort.Text, lPort) = True AndAlso lPort >= 1 AndAlso lPort <= 65535 Then
             DialogResult = Windows.Forms.DialogResult.OK
             Me.Close()
             Exit Sub
