@@ -292,11 +292,10 @@ Public Class clsGeneralClient
     Private Sub MyNormalize(ByRef smsg As String)
         Dim i As Integer = -1
         i = smsg.IndexOf(vbCrLf)
-        ' Characters are removed from the front only while the text starts with CR LF; a CR LF
-        ' later in the text is left alone.
+        ' Each CR LF pair at the front is removed; a CR LF later in the text is left alone.
         While i = 0 And smsg.Length > 0
             If smsg(i) = ControlChars.Lf Or smsg(i) = ControlChars.Cr Then
-                smsg = smsg.Remove(i, 1)
+                smsg = smsg.Remove(i, 2)
             Else
                 Exit Sub
             End If
@@ -500,6 +499,7 @@ Label1:
     Public Function Connect(ByVal sServer As String) As String
         Dim ex As Exception
         Try
+            m_sServer = sServer
             m_Parent.bRetry = True
             Me.EnableConnection() = True
             Me.EnableMsg() = True
