@@ -208,7 +208,7 @@ Public Class clsGeneralClient
                 Try
                     j = ns.Read(bytes, 0, bytes.Length)
                     If j = 0 Then Exit While
-                    System.Threading.Interlocked.Add(m_nResBytes, CLng(j))
+                    System.Threading.Interlocked.Add(m_nResBytes, j)
                     ' Code page 1256 is single-byte, so a chunk boundary never splits a character.
                     sin = System.Text.Encoding.GetEncoding(1256).GetString(bytes, 0, j)
                     GiveMsg(sin)
@@ -580,7 +580,7 @@ Label1:
                     Finally
                         m_mutexCommand.ReleaseMutex()
                     End Try
-                    System.Threading.Interlocked.Add(m_nSentBytes, CLng(Phr.Length))
+                    System.Threading.Interlocked.Add(m_nSentBytes, Phr.Length)
                     Exit While
                 Catch ex As Exception
 
