@@ -257,7 +257,7 @@ Public Class clsGeneralClient
                 Connect()
                 m_Count += 1
                 If m_bStop Then Exit Sub
-                ' here this connection is faaid
+                ' here this connection has failed
                 res = m_Parent.BeginInvoke(m_Parent._dlgTryToConnect, New Object() {m_sServer, m_Count})
                 m_Parent.BeginInvoke(m_Parent._dlgConnectionStateChanged, New Object() {m_sServer, enmConnectionState.DisConnected})
                 ' The next attempt waits until the form has finished handling the retry notice,
