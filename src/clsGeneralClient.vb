@@ -441,9 +441,6 @@ Label1:
             ' Keeps only the text after the final separator so the unfinished tail is joined with
             ' the next received chunk.
             i = m_sMsg.LastIndexOfAny(sep)
-            If i < 0 Then
-                i = m_sMsg.LastIndexOf("$")
-            End If
 
             If (i >= 0) Then
                 m_sMsg = m_sMsg.Remove(0, i + 1)
