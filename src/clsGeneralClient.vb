@@ -494,7 +494,6 @@ Label1:
         m_Parent.bRetry = False
     End Sub
     Public Function Connect(ByVal sServer As String) As String
-        Dim ex As Exception
         Try
             m_sServer = sServer
             m_Parent.bRetry = True
@@ -502,7 +501,7 @@ Label1:
             Me.EnableMsg() = True
             EnableCommands() = True
             Return String.Empty
-        Catch ex
+        Catch ex As Exception
 
             Return ex.Message
         End Try
