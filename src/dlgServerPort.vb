@@ -19,7 +19,7 @@ Public Class dlgServerPort
 
         ' Only text that parses as a port from 1 to 65535 returns OK; a sign or surrounding spaces
         ' still parse.
-        If Int32.TryParse(txtPort.Text, lPort) = True AndAlso lPort >= 1 AndAlso lPort <= 65535 Then
+        If Int32.TryParse(txtPort.Text, lPort) = True AndAlso lPort > Net.IPEndPoint.MinPort AndAlso lPort <= Net.IPEndPoint.MaxPort Then
             DialogResult = Windows.Forms.DialogResult.OK
             Me.Close()
             Exit Sub

@@ -226,7 +226,7 @@ Public Class frmTelnet
             arr = cmd.Split(",")
             If arr.Length > 0 Then
                 m_sServer = arr(0) '\\127.0.0.1,2022
-                If Integer.TryParse(arr(1), m_nPort) AndAlso m_nPort >= 1 AndAlso m_nPort <= 65535 Then
+                If Integer.TryParse(arr(1), m_nPort) AndAlso m_nPort > Net.IPEndPoint.MinPort AndAlso m_nPort <= Net.IPEndPoint.MaxPort Then
                     bInitServerPort = True
                 End If
             End If
